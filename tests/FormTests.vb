@@ -65,9 +65,11 @@ Public Class ProgramTests
         Using program = Process.Start(start)
             Dim window = Xdotool($"search --sync --name ""{title}""")
             ' Keys that come before Form1 is ready are lost, so alt+F4 (終了) is pressed until it closes.
-            Do
+            For attempt = 1 To 10
                 Xdotool($"windowfocus --sync {window} key alt+F4")
-            Loop Until program.WaitForExit(1000)
+                If program.WaitForExit(1000) Then Exit For
+            Next
+            Assert.True(program.HasExited)
             Assert.Equal(0, program.ExitCode)
         End Using
         Dim saved = XDocument.Load(IO.Directory.GetFiles(settings, "user.config", IO.SearchOption.AllDirectories).Single())
@@ -76,10 +78,11 @@ Public Class ProgramTests
     End Sub
 
     Private Function Xdotool(arguments As String) As String
-        Dim run As New ProcessStartInfo("xdotool", arguments) With {.UseShellExecute = False, .RedirectStandardOutput = True}
+        Dim run As New ProcessStartInfo("timeout", "20 xdotool " & arguments) With {.UseShellExecute = False, .RedirectStandardOutput = True}
         Using command = Process.Start(run)
             Dim output = command.StandardOutput.ReadToEnd()
-            Assert.True(command.WaitForExit(10000))
+            command.WaitForExit()
+            Assert.Equal(0, command.ExitCode)
             Return output.Trim()
         End Using
     End Function
