@@ -140,8 +140,7 @@ Public Class SerialPort
     End Sub
 
     Public Sub SendByteArray(bytes As Byte(), count As Integer)
-        If tty Is Nothing Then Throw New InvalidOperationException("the port is not open")
-        tty.Write(bytes, 0, count)
+        OpenTty().Write(bytes, 0, count)
     End Sub
 
     ''' <summary>
@@ -162,9 +161,13 @@ Public Class SerialPort
     End Function
 
     Private Function WaitForInput(timeoutMs As Integer) As Boolean
-        If tty Is Nothing Then Throw New InvalidOperationException("the port is not open")
-        Dim fds As Pollfd() = {New Pollfd With {.fd = tty.Handle, .events = PollEvents.POLLIN}}
+        Dim fds As Pollfd() = {New Pollfd With {.fd = OpenTty().Handle, .events = PollEvents.POLLIN}}
         Return Syscall.poll(fds, 1UI, timeoutMs) > 0
+    End Function
+
+    Private Function OpenTty() As UnixStream
+        If tty Is Nothing Then Throw New InvalidOperationException("the port is not open")
+        Return tty
     End Function
 
     Protected Overrides Sub Dispose(disposing As Boolean)
