@@ -247,7 +247,7 @@ Public Class Form1
 
         PortList = GetComPortsByKeyword("USB-SERIAL CH340")
 
-        If PortList Is Nothing Then
+        If PortList Is Nothing OrElse PortList.Length = 0 Then
             If isMessageNeed Then
                 ' 見つからなければ警告してAbort
                 MyMessageBox.Show("通信ポートが見つかりません。USBケーブルを接続(または抜き差し)してください",

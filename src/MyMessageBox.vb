@@ -30,7 +30,8 @@ Public NotInheritable Class MyMessageBox
 
 
         ' --- フォーム作成 ---
-        Using frm As New Form()
+        ' The label and every button share msgFont, which is disposed after the form.
+        Using msgFont As New Font("Meiryo UI", fontSize), frm As New Form()
 
             frm.Text = title
             frm.StartPosition = FormStartPosition.CenterScreen
@@ -57,7 +58,7 @@ Public NotInheritable Class MyMessageBox
             ' メッセージ
             Dim lbl As New Label With {
             .Text = message,
-            .Font = New Font("Meiryo UI", fontSize),
+            .Font = msgFont,
             .AutoSize = True,
             .MaximumSize = New Size(500, 0)
         }
@@ -73,7 +74,7 @@ Public NotInheritable Class MyMessageBox
             ' ボタン
             Dim btnOK As New Button With {
             .Text = "OK",
-            .Font = New Font("Meiryo UI", fontSize),
+            .Font = msgFont,
             .AutoSize = True
         }
             ' Setting DialogResult closes the modal form, and ShowDialog returns that value.
@@ -81,7 +82,7 @@ Public NotInheritable Class MyMessageBox
 
             Dim btnCancel As New Button With {
             .Text = "キャンセル",
-            .Font = New Font("Meiryo UI", fontSize),
+            .Font = msgFont,
             .AutoSize = True
         }
             AddHandler btnCancel.Click, Sub() frm.DialogResult = DialogResult.Cancel
@@ -107,7 +108,6 @@ Public NotInheritable Class MyMessageBox
             Dim rightOffset = 20
             Dim bottomOffset = 20
 
-            ' Any other button value adds no buttons and no AcceptButton.
             Select Case buttons
                 Case MessageBoxButtons.OK
                     frm.Controls.Add(btnOK)
@@ -126,12 +126,50 @@ Public NotInheritable Class MyMessageBox
 
                     frm.AcceptButton = btnOK
                     frm.CancelButton = btnCancel
+
+                Case MessageBoxButtons.YesNo, MessageBoxButtons.YesNoCancel,
+                     MessageBoxButtons.RetryCancel, MessageBoxButtons.AbortRetryIgnore
+                    ' The buttons from left to right; each closes the form with its own result.
+                    Dim row As Button()
+                    Select Case buttons
+                        Case MessageBoxButtons.YesNo
+                            row = {NewButton("はい", DialogResult.Yes, msgFont), NewButton("いいえ", DialogResult.No, msgFont)}
+                        Case MessageBoxButtons.YesNoCancel
+                            row = {NewButton("はい", DialogResult.Yes, msgFont), NewButton("いいえ", DialogResult.No, msgFont), btnCancel}
+                            frm.CancelButton = btnCancel
+                        Case MessageBoxButtons.RetryCancel
+                            row = {NewButton("再試行", DialogResult.Retry, msgFont), btnCancel}
+                            frm.CancelButton = btnCancel
+                        Case Else
+                            row = {NewButton("中止", DialogResult.Abort, msgFont), NewButton("再試行", DialogResult.Retry, msgFont),
+                                   NewButton("無視", DialogResult.Ignore, msgFont)}
+                    End Select
+                    frm.Controls.AddRange(row)
+
+                    ' Placed from the right edge leftwards, as the OKCancel pair is, on a form widened
+                    ' where the row is wider than the message.
+                    w = Math.Max(w, row.Sum(Function(b) b.Width + btnSpacing) - btnSpacing + 40)
+                    Dim x = w - rightOffset
+                    For i = row.Length - 1 To 0 Step -1
+                        row(i).Location = New Point(x - row(i).Width, h - row(i).Height - bottomOffset)
+                        x = row(i).Left - btnSpacing
+                    Next
+
+                    frm.AcceptButton = row(0)
             End Select
 
             frm.ClientSize = New Size(w, h)
 
-            Return frm.ShowDialog()
+            Dim result = frm.ShowDialog()
+            ' The icon bitmap is a copy made for this box; disposing the form leaves it.
+            If pic.Image IsNot Nothing Then pic.Image.Dispose()
+            Return result
         End Using
+    End Function
+
+    ' 結果つきボタン（押すとその結果でフォームを閉じる）
+    Private Shared Function NewButton(text As String, result As DialogResult, font As Font) As Button
+        Return New Button With {.Text = text, .Font = font, .AutoSize = True, .DialogResult = result}
     End Function
 
     ' --- 呼び出し用オーバーロード（3引数） ---

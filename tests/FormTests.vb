@@ -48,6 +48,13 @@ Public Class FormTests
         Assert.Single(Answering("OK", Sub() form.終了XToolStripMenuItem.PerformClick()))
         Assert.True(form.IsDisposed)
     End Sub
+
+    <Fact>
+    Sub MessageBoxReturnsTheButtonChosen()
+        Dim result As DialogResult
+        Answering("いいえ", Sub() result = MyMessageBox.Show("書き込みますか?", "確認", MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question))
+        Assert.Equal(DialogResult.No, result)
+    End Sub
 End Class
 
 ''' <summary>Jobs 1, 2 and 6 through the program's own start, in a process of its own.</summary>

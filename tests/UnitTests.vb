@@ -73,8 +73,8 @@ Public Class UnitTests
         For Each withDevice In {True, False}
             Using link As New UnitLink(withDevice), form = OpenForm1()
                 Dim shown = Answering("OK", Sub() result = form.AutoOpeningComPort(True))
-                Assert.StartsWith("通信できません。USBケーブルを接続(または抜き差し)してください", shown.Single())
-                Assert.Equal(-2, result)
+                Assert.StartsWith(If(withDevice, "通信できません。", "通信ポートが見つかりません。"), shown.Single())
+                Assert.Equal(If(withDevice, -2, -1), result)
             End Using
         Next
     End Sub
