@@ -1,4 +1,4 @@
-''' <summary>Jobs 1, 2 and 6: the start, choosing model and diameter, and exit.</summary>
+''' <summary>The start, choosing model and diameter, and exit.</summary>
 Public Class FormTests
 
     <Theory>
@@ -57,7 +57,7 @@ Public Class FormTests
     End Sub
 End Class
 
-''' <summary>Jobs 1, 2 and 6 through the program's own start, in a process of its own.</summary>
+''' <summary>The program's own start and exit, in a process of its own.</summary>
 Public Class ProgramTests
 
     <Fact>

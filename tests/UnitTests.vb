@@ -1,6 +1,6 @@
 Imports Unit
 
-''' <summary>Jobs 3, 4 and 5: write, read back and version information, over a pty pair.</summary>
+''' <summary>Write, read back and version information, over a pty pair.</summary>
 Public Class UnitTests
 
     Sub New()
