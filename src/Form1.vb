@@ -566,14 +566,14 @@ Public Class Form1
         ' integer. Example: 720 mm on a 690 mm model gives 720 / 690 * 1024 = 1068.5, which is
         ' sent as 1069. The OEM diameter always gives exactly 1024. Within numDiameter's 500 to
         ' 1000 mm range the result stays between 739 and 1484, so it fits in two bytes.
-        Dim tireDiameter_mm As Integer = CType((numDiameter.Value / gTireDiameter(cbCarType.SelectedIndex)) * 1024, Integer)
+        Dim tireDiameterRatio As Integer = CType((numDiameter.Value / gTireDiameter(cbCarType.SelectedIndex)) * 1024, Integer)
 
         SndByte(1) = &H2
         ' Both fields go out big-endian: pack 1 becomes 00 01 and ratio 1069 becomes 04 2D.
         SndByte(2) = CByte((carType >> 8) And &HFF)
         SndByte(3) = CByte(carType And &HFF)
-        SndByte(4) = CByte((tireDiameter_mm >> 8) And &HFF)
-        SndByte(5) = CByte(tireDiameter_mm And &HFF)
+        SndByte(4) = CByte((tireDiameterRatio >> 8) And &HFF)
+        SndByte(5) = CByte(tireDiameterRatio And &HFF)
 
         ' Calc Checksum
         Dim SumCheck As Integer = 0
@@ -714,14 +714,14 @@ Public Class Form1
         ' Uses the same big-endian layout as the write. The ratio is shown divided by 1024, so
         ' 1069 appears as "1.04".
         Dim carType As Integer = (CInt(RcvByte(2)) << 8) + RcvByte(3)
-        Dim tireDiameter_mm As Integer = (CInt(RcvByte(4)) << 8) + RcvByte(5)
+        Dim tireDiameterRatio As Integer = (CInt(RcvByte(4)) << 8) + RcvByte(5)
         ' Zero in either field is taken to mean nothing is stored.
-        If carType = 0 Or tireDiameter_mm = 0 Then
+        If carType = 0 Or tireDiameterRatio = 0 Then
             MyMessageBox.Show("設定が書き込まれていないか、値が異常です", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return
         Else
             MyMessageBox.Show(
-                "現在、ECUが認識する車速の " + (tireDiameter_mm / 1024).ToString("0.00") + " 倍の値をスピードメーターに出力しています" + vbNewLine +
+                "現在、ECUが認識する車速の " + (tireDiameterRatio / 1024).ToString("0.00") + " 倍の値をスピードメーターに出力しています" + vbNewLine +
                 "(通信パック:" + carType.ToString + ")", "内部値確認",
                 MessageBoxButtons.OK, MessageBoxIcon.Information)
         End If
