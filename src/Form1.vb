@@ -561,7 +561,7 @@ Public Class Form1
             End If
         End If
 
-        Dim carType As Integer = CType(gCarType(cbCarType.SelectedIndex, 1), Integer)
+        Dim packNumber As Integer = CType(gCarType(cbCarType.SelectedIndex, 1), Integer)
         ' Ratio of the entered diameter to the OEM diameter, in units of 1/1024 and rounded to an
         ' integer. Example: 720 mm on a 690 mm model gives 720 / 690 * 1024 = 1068.5, which is
         ' sent as 1069. The OEM diameter always gives exactly 1024. Within numDiameter's 500 to
@@ -570,8 +570,8 @@ Public Class Form1
 
         SndByte(1) = &H2
         ' Both fields go out big-endian: pack 1 becomes 00 01 and ratio 1069 becomes 04 2D.
-        SndByte(2) = CByte((carType >> 8) And &HFF)
-        SndByte(3) = CByte(carType And &HFF)
+        SndByte(2) = CByte((packNumber >> 8) And &HFF)
+        SndByte(3) = CByte(packNumber And &HFF)
         SndByte(4) = CByte((tireDiameterRatio >> 8) And &HFF)
         SndByte(5) = CByte(tireDiameterRatio And &HFF)
 
@@ -713,16 +713,16 @@ Public Class Form1
 
         ' Uses the same big-endian layout as the write. The ratio is shown divided by 1024, so
         ' 1069 appears as "1.04".
-        Dim carType As Integer = (CInt(RcvByte(2)) << 8) + RcvByte(3)
+        Dim packNumber As Integer = (CInt(RcvByte(2)) << 8) + RcvByte(3)
         Dim tireDiameterRatio As Integer = (CInt(RcvByte(4)) << 8) + RcvByte(5)
         ' Zero in either field is taken to mean nothing is stored.
-        If carType = 0 Or tireDiameterRatio = 0 Then
+        If packNumber = 0 Or tireDiameterRatio = 0 Then
             MyMessageBox.Show("設定が書き込まれていないか、値が異常です", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return
         Else
             MyMessageBox.Show(
                 "現在、ECUが認識する車速の " + (tireDiameterRatio / 1024).ToString("0.00") + " 倍の値をスピードメーターに出力しています" + vbNewLine +
-                "(通信パック:" + carType.ToString + ")", "内部値確認",
+                "(通信パック:" + packNumber.ToString + ")", "内部値確認",
                 MessageBoxButtons.OK, MessageBoxIcon.Information)
         End If
     End Sub
