@@ -238,10 +238,8 @@ Public Class Form1
         ' bytes 2 and 3, the stored-settings status in byte 4 and the car power state in byte 5.
         Dim SndByte As Byte() = {&H5A, &H0, &H0, &H0, &H0, &H0, &H0}
         Dim RcvByte As Byte() = New Byte(100) {}
-        Dim RcvByte2 As Byte() = New Byte(100) {}
         Dim PortList As String()
         Dim SndLen, RcvLen As Integer
-        Dim i As Integer = 0
         Dim RcvFlag As Boolean = False
         Dim ComPortStr As String = ""
 
@@ -268,7 +266,7 @@ Public Class Form1
                     ' If opening throws, the remaining ports are skipped for this round.
                     Try
                         SerialPort1.Open()
-                    Catch Exception As System.Exception
+                    Catch ex As System.Exception
                         ' COM_FILEの可能性あり（抜け対策）
                         Exit For
                     End Try
@@ -398,9 +396,6 @@ Public Class Form1
             ' Any value already in byte 6 is overwritten.
             SumCheck = SumCheck - bTransmitCommand(i)
         Next i
-        For j = 0 To 5
-            bTransmitCommand(j) = bTransmitCommand(j)
-        Next j
         bTransmitCommand(6) = CType(SumCheck And &HFF, Byte)
 
         ' Ensures at least one attempt when tryCount is zero or negative.
@@ -530,9 +525,6 @@ Public Class Form1
         For i = 0 To 5
             SumCheck = SumCheck - bTransmitCommand(i)
         Next i
-        For j = 0 To 5
-            bTransmitCommand(j) = bTransmitCommand(j)
-        Next j
         bTransmitCommand(6) = CType(SumCheck And &HFF, Byte)
 
         err = 0
