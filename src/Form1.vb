@@ -298,8 +298,7 @@ Public Class Form1
                         If RcvLen > 0 Then
                             RcvFlag = True
                             ' Big-endian: bytes 01 2C give firmware number 300.
-                            gHWFirmwareNo = (Convert.ToInt16(RcvByte(2)) * 256) +
-                                            Convert.ToInt16(RcvByte(3))
+                            gHWFirmwareNo = (RcvByte(2) * 256) + RcvByte(3)
                             gFirmwareStr = gHWFirmwareNo.ToString
                             gEEPError = RcvByte(4)
                             gCarPowerStat = RcvByte(5)
